@@ -105,16 +105,16 @@ namespace _1cppTest.Tests
 		[Fact]
 		public void ComSurfaceCarriesTheDeclaredGuidsAndDispIds()
 		{
-			Type type = typeof(UserControl1), events = typeof(UserControl1.__UserControl1);
+			Type type = typeof(UserControl1), eventSource = typeof(UserControl1.__UserControl1);
 			Assert.Equal(new Guid(UserControl1._ClassId), type.GUID);
 			Assert.Equal(new Guid(UserControl1._InterfaceId), typeof(UserControl1._UserControl1).GUID);
-			Assert.Equal(new Guid(UserControl1._EventId), events.GUID);
+			Assert.Equal(new Guid(UserControl1._EventId), eventSource.GUID);
 			Assert.True(typeof(UserControl1._UserControl1).IsAssignableFrom(type));
-			Assert.Equal(events.FullName, type.GetCustomAttribute<ComSourceInterfacesAttribute>().Value);
+			Assert.Equal(eventSource.FullName, type.GetCustomAttribute<ComSourceInterfacesAttribute>().Value);
 
 			Assert.Equal(1, typeof(UserControl1._UserControl1).GetProperty("Val").GetCustomAttribute<DispIdAttribute>().Value);
-			Assert.Equal(1, events.GetMethod("ValChanged").GetCustomAttribute<DispIdAttribute>().Value);
-			Assert.Equal(2, events.GetMethod("ChangeText").GetCustomAttribute<DispIdAttribute>().Value);
+			Assert.Equal(1, eventSource.GetMethod("ValChanged").GetCustomAttribute<DispIdAttribute>().Value);
+			Assert.Equal(2, eventSource.GetMethod("ChangeText").GetCustomAttribute<DispIdAttribute>().Value);
 		}
 	}
 }

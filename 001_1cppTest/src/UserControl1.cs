@@ -118,7 +118,7 @@ namespace _1cppTest
 		{
 			// Adding the Control subkey under this class's CLSID is what lets COM hosts list and
 			// embed it as a control. It runs during COM registration.
-			Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("CLSID\\{" + _ClassId + "}\\Control");
+			Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("CLSID\\{" + _ClassId + "}\\Control").Close();
 		}
 
 		private ValChangedEventHandler ValChangedEvent;

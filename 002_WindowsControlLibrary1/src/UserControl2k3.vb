@@ -45,6 +45,7 @@ Public Class UserControl2k3
         'This can be programmed at the time of installation also
         Dim key As RegistryKey = Registry.ClassesRoot.CreateSubKey("CLSID\{" _
                     + UserControl2k3._ClassId + "}" + "\Control")
+        key.Close()
     End Sub
 
     Private Sub UserControl1_Paint1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint

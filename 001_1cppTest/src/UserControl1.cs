@@ -1,6 +1,4 @@
-using Microsoft.VisualBasic.CompilerServices;
 using System;
-using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
 
@@ -57,30 +55,28 @@ namespace _1cppTest
 		{
 			add
 			{
-				ValChangedEventHandler eventHandler3 = default(ValChangedEventHandler);
-				ValChangedEventHandler valChangedEvent = this.ValChangedEvent;
+				ValChangedEventHandler current = ValChangedEvent;
 				while (true)
 				{
-					eventHandler3 = valChangedEvent;
-					ValChangedEventHandler eventHandler = (ValChangedEventHandler)Delegate.Combine(eventHandler3, value);
+					ValChangedEventHandler previous = current;
+					ValChangedEventHandler updated = (ValChangedEventHandler)Delegate.Combine(previous, value);
 					// This is a lock-free retry loop. If another thread changed the field between
 					// the read and the exchange, CompareExchange returns the other value and the
 					// combine is redone on it.
-					valChangedEvent = System.Threading.Interlocked.CompareExchange(ref ValChangedEvent, eventHandler, eventHandler3);
-					if (ReferenceEquals(valChangedEvent, eventHandler3)) break;
+					current = System.Threading.Interlocked.CompareExchange(ref ValChangedEvent, updated, previous);
+					if (ReferenceEquals(current, previous)) break;
 				}
 			}
 
 			remove
 			{
-				ValChangedEventHandler eventHandler3 = default(ValChangedEventHandler);
-				ValChangedEventHandler valChangedEvent = this.ValChangedEvent;
+				ValChangedEventHandler current = ValChangedEvent;
 				while (true)
 				{
-					eventHandler3 = valChangedEvent;
-					ValChangedEventHandler eventHandler = (ValChangedEventHandler)Delegate.Remove(eventHandler3, value);
-					valChangedEvent = System.Threading.Interlocked.CompareExchange(ref ValChangedEvent, eventHandler, eventHandler3);
-					if (ReferenceEquals(valChangedEvent, eventHandler3)) break;
+					ValChangedEventHandler previous = current;
+					ValChangedEventHandler updated = (ValChangedEventHandler)Delegate.Remove(previous, value);
+					current = System.Threading.Interlocked.CompareExchange(ref ValChangedEvent, updated, previous);
+					if (ReferenceEquals(current, previous)) break;
 				}
 			}
 		}
@@ -89,27 +85,25 @@ namespace _1cppTest
 		{
 			add
 			{
-				ChangeTextEventHandler eventHandler3 = default(ChangeTextEventHandler);
-				ChangeTextEventHandler changeTextEvent = this.ChangeTextEvent;
+				ChangeTextEventHandler current = ChangeTextEvent;
 				while (true)
 				{
-					eventHandler3 = changeTextEvent;
-					ChangeTextEventHandler eventHandler = (ChangeTextEventHandler)Delegate.Combine(eventHandler3, value);
-					changeTextEvent = System.Threading.Interlocked.CompareExchange(ref ChangeTextEvent, eventHandler, eventHandler3);
-					if (ReferenceEquals(changeTextEvent, eventHandler3)) break;
+					ChangeTextEventHandler previous = current;
+					ChangeTextEventHandler updated = (ChangeTextEventHandler)Delegate.Combine(previous, value);
+					current = System.Threading.Interlocked.CompareExchange(ref ChangeTextEvent, updated, previous);
+					if (ReferenceEquals(current, previous)) break;
 				}
 			}
 
 			remove
 			{
-				ChangeTextEventHandler eventHandler3 = default(ChangeTextEventHandler);
-				ChangeTextEventHandler changeTextEvent = this.ChangeTextEvent;
+				ChangeTextEventHandler current = ChangeTextEvent;
 				while (true)
 				{
-					eventHandler3 = changeTextEvent;
-					ChangeTextEventHandler eventHandler = (ChangeTextEventHandler)Delegate.Remove(eventHandler3, value);
-					changeTextEvent = System.Threading.Interlocked.CompareExchange(ref ChangeTextEvent, eventHandler, eventHandler3);
-					if (ReferenceEquals(changeTextEvent, eventHandler3)) break;
+					ChangeTextEventHandler previous = current;
+					ChangeTextEventHandler updated = (ChangeTextEventHandler)Delegate.Remove(previous, value);
+					current = System.Threading.Interlocked.CompareExchange(ref ChangeTextEvent, updated, previous);
+					if (ReferenceEquals(current, previous)) break;
 				}
 			}
 		}
@@ -164,18 +158,14 @@ namespace _1cppTest
 
 		private void TextBox1_TextChanged(object sender, EventArgs e)
 		{
-			// The local copy keeps a handler removed mid-call from turning the field null between
-			// the check and the invoke.
-			ChangeTextEventHandler changeTextEvent = ChangeTextEvent;
-			changeTextEvent?.Invoke(TextBox1.Text);
+			ChangeTextEvent?.Invoke(TextBox1.Text);
 		}
 
 		private void Button1_Click(object sender, EventArgs e)
 		{
-			ChangeTextEventHandler changeTextEvent = ChangeTextEvent;
 			// The button reports a fixed message through ChangeText, so the host cannot tell a
 			// click from an edit by the event alone.
-			changeTextEvent?.Invoke("AA!!! нажали кнопку на активИхе!!");
+			ChangeTextEvent?.Invoke("AA!!! нажали кнопку на активИхе!!");
 		}
 	}
 }

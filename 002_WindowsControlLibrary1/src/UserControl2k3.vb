@@ -28,7 +28,7 @@ Public Class UserControl2k3
             Val = TextBox1.Text
         End Get
         Set(ByVal Value As String)
-            TextBox1.Text() = Value
+            TextBox1.Text = Value
             ' Raised on every set, even with unchanged text; typing in the box never raises
             ' it.
             RaiseEvent ValChanged()
@@ -48,7 +48,7 @@ Public Class UserControl2k3
         key.Close()
     End Sub
 
-    Private Sub UserControl1_Paint1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub UserControl2k3_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         TextBox1.Refresh()
     End Sub
 End Class
